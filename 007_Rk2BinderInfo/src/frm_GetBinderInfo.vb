@@ -109,7 +109,7 @@ Public Class frm_GetBinderInfo
         fileDelete()
         lb_AllBinderInfo.Text = "バインダ情報を取得中です。"
         Application.DoEvents()
-        RkPut2AllBinderinfo.Rk2PutAllBinderInfo(RkSysComPath, Rk2LinkFolderPath, Result)
+        RkPut2AllBinderinfo.Rk2PutAllBinderTable(RkSysComPath, Rk2LinkFolderPath, Result)
         ' On failure this returns before reading the CSV, so the batch-mode check does not run.
         If Result <> 0 Then
             ErrMsg1.Text = "バインダ情報の取得でエラーが発生しました Result=" & Result.ToString
@@ -509,7 +509,7 @@ Public Class frm_GetBinderInfo
                 Continue For
             End If
 
-            Rk2GetPos.Rk2GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
+            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
 
             ' The position (page, number, binder number) is prefixed to each row. This lets rows
             ' be compared on their first three fields in OmitDaburi.
@@ -532,7 +532,7 @@ Public Class frm_GetBinderInfo
                 Continue For
             End If
 
-            Rk2GetPos.Rk2GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
+            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
 
             PosNonIndexBinderlist.Add(iPage & "," & iNum & "," & iBinderNo & "," & TargetBinderInfolist(l))
         Next
