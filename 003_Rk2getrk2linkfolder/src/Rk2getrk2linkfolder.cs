@@ -196,6 +196,9 @@ namespace Rk2getrk2linkfolder
                 if (ShowStatelist[i3] == "1")
                    
                 {
+                    // The link folder at the same index is the one shown, as DataFolder is for CS.
+                    currentlinkfolderlist.Add(Linkfolderlist[i3]);
+                    Result = 0;
                     break;
                 }
             }

@@ -328,6 +328,9 @@ Public Class Rk2GetRaku2Info
             If Binderinistring.StartsWith("BackColor=") = True Then
                 BackColor = Binderinistring.Replace("BackColor=", "")
             End If
+            If Binderinistring.StartsWith("Label=") = True Then
+                Label = Binderinistring.Replace("Label=", "")
+            End If
             '　　　オ)総ページ数
             If Binderinistring.StartsWith("PageTotal=") = True Then
                 PageTotal = Binderinistring.Replace("PageTotal=", "")
@@ -444,6 +447,26 @@ Public Class Rk2GetRaku2Info
                         CompalePlage = sectorstring
                         pageparameter = listpagearray(1)
                     End If
+                    ' A record is appended when the page name differs from the last one seen. That
+                    ' happens on the Flag line that opens each page, and the fields collected for the
+                    ' page before it are cleared.
+                    If PageInfoF <> CompalePlage Then
+                        PageInfoList.Add(CompalePlage)
+                        PageInfoF = CompalePlage
+                        IndexContentP = ""
+                        IndexColor_RedP = ""
+                        IndexColor_GreenP = ""
+                        IndexColor_BlueP = ""
+                        IndexHeightP = ""
+                        IndexTopPosP = ""
+                        FilePageP = ""
+                        PswPdfP = ""
+                        InsProdFlgP = ""
+                        ContentFlagP = ""
+                        ContentTypeP = ""
+                        ContentNoPageP = ""
+                        ContentTextP = ""
+                    End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexContent", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexContent", "")
                         If CompalePlage = sectorstring Then
@@ -523,15 +546,11 @@ Public Class Rk2GetRaku2Info
                         End If
                     End If
 
-                    ' A record is appended when the page name differs from the last one emitted.
-                    ' That happens on the Flag line that opens each page, so the record takes its
-                    ' name and Flag value from that line and its other fields from whatever was
-                    ' collected since the previous record.
-                    If PageInfoF <> CompalePlage Then
-                        ' Record layout: name, Flag, FilePageID, PswPdf, InsProdFlg, ContentFlag,
-                        ' ContentType, ContentNoPage, ContentText, making nine comma-separated
-                        ' fields.
-                        PageInfoF = sectorstring & "," _
+                    ' The page's record is rewritten with each of its lines, so it carries its own
+                    ' fields. Record layout: name, Flag, FilePageID, PswPdf, InsProdFlg, ContentFlag,
+                    ' ContentType, ContentNoPage, ContentText, making nine comma-separated fields.
+                    If PageInfoList.Count > 0 Then
+                        PageInfoList(PageInfoList.Count - 1) = CompalePlage & "," _
                                   & pageparameter & "," _
                                   & FilePageP & "," _
                                   & PswPdfP & "," _
@@ -540,24 +559,6 @@ Public Class Rk2GetRaku2Info
                                   & ContentTypeP & "," _
                                   & ContentNoPageP & "," _
                                   & ContentTextP
-                        PageInfoList.Add(PageInfoF)
-                        ' Remember the emitted page name so that the page's later lines do not
-                        ' produce another record.
-                        PageInfoF = CompalePlage
-                        pageparameter = ""
-                        IndexContentP = ""
-                        IndexColor_RedP = ""
-                        IndexColor_GreenP = ""
-                        IndexColor_BlueP = ""
-                        IndexHeightP = ""
-                        IndexTopPosP = ""
-                        FilePageP = ""
-                        PswPdfP = ""
-                        InsProdFlgP = ""
-                        ContentFlagP = ""
-                        ContentTypeP = ""
-                        ContentNoPageP = ""
-                        ContentTextP = ""
                     End If
 
                 End If

@@ -192,6 +192,8 @@ Public Class frm_GetBinderInfo
 
         InfoMsg1.Text = "アノテーション有無をチェックします"
         Application.DoEvents()
+        ' Each check starts with an empty error list, so an earlier run's errors are not written again.
+        Errlist = New List(Of String)
 
         PBar_Annotation.Value = 0
         PBar_Annotation.Minimum = 0
@@ -201,8 +203,6 @@ Public Class frm_GetBinderInfo
         Rk2GetRaku2Info.GetSyokoNamelist(Rk2LinkFolderPath, Result)
         If Result <> 0 Then
             ErrMsg1.Text = "Rk2GetRaku2Info.GetSyokoNamelist Result=" & Result.ToString
-            ' Errlist lives as long as the form and nothing shown clears it, so entries from
-            ' earlier runs are written to the error CSV again.
             Errlist.Add("Rk2GetRaku2Info.GetCabinetNamelist," & Result)
         End If
         Dim SyokoNamelist As List(Of String) = New List(Of String)
@@ -421,9 +421,9 @@ Public Class frm_GetBinderInfo
             Directory.Delete(IndexInfoFolder, True)
         End If
 
-        ContentFolder = System_Data_Folder.Replace("Data", "ContensInfo")
-        If Directory.Exists(IndexInfoFolder) Then
-            Directory.Delete(IndexInfoFolder, True)
+        ContentFolder = System_Data_Folder.Replace("Data", "ContentsInfo")
+        If Directory.Exists(ContentFolder) Then
+            Directory.Delete(ContentFolder, True)
         End If
 
         Dim System_BinderInfo_FilePath As String

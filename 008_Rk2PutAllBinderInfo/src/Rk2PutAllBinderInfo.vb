@@ -113,6 +113,8 @@ Public Class Rk2PutAllBinderInfo
         ' pdf paths in the output.
         LinkFolder_PathName = ctlini.LinkFolder
         Raku2URL = ctlini.LinkFolder
+        ' Put_AllCrtTable writes the pdf column with "/" for model CS.
+        Raku2Model = ctlini.Raku2Model
 
 
         '********************************************************************
