@@ -49,6 +49,27 @@ Public Class SettingsWindowTests
         f.Close()
     End Sub
 
+    ''' <summary>
+    ''' 戻る closes the dialog with Dispose once its question is answered; the timer does that.
+    ''' </summary>
+    <Fact>
+    Public Sub Job2_Settings_WhenTheDialogCloses_TheMainWindowRereadsAndStaysUsable()
+        NewRunFolder()
+        Dim f As frm_main = Opened(Of frm_main)()
+        LaySettings("CS")
+        WriteIni("C:/Program Files (x86)/PFU/Raku2ENT/Raku2Lib.ini", "[Raku2Lib]", "DataFolder=""C:\Raku2Link""")
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Application.OpenForms("frm_EvtSet").Dispose()
+                           End Sub
+        t.Start()
+        MouseClick(f, "btn_EnvSet")
+        Assert.Equal("C:\Raku2Link", Ctl(f, "lb_CurrentLinkFlder").Text)
+        Assert.True(f.Enabled)
+        f.Close()
+    End Sub
+
     <Theory>
     <InlineData("", "C:\Raku2Link", "Data履歴格納フォルダが入力されていません")>
     <InlineData("C:\Rk2BinderInfo\Data", "", "楽2ライブラリリンクフォルダが入力されていません")>

@@ -102,6 +102,8 @@ Public Class frm_main
 #Region "環境設定ボタンクリック"
     Private Sub btn_EnvSet_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_EnvSet.MouseClick
         frm_EvtSet.ShowDialog()
+        ' Mono leaves this window disabled when the dialog closes itself with Dispose.
+        Me.Enabled = True
 
         ' Rereads the settings after the dialog closes so the edition and link folder reflect any
         ' changes made there.
@@ -114,6 +116,7 @@ Public Class frm_main
 #Region "バインダ情報ボタンクリック"
     Private Sub btn_バインダ情報_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_バインダ情報.MouseClick
         frm_GetBinderInfo.ShowDialog()
+        Me.Enabled = True
 
     End Sub
 #End Region
