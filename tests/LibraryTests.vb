@@ -92,8 +92,12 @@ Public Class SettingsIniTests
         common.RkSystemCommon("C:\I")
         Assert.Equal({"C:\I", "C:\Data", """k"""}, {common.Rk2ini, common.Rk2Data, common.Rk2license})
         Dim ctl As New Rk2Systemctlini.Rk2Systemctlini
-        ctl.GetSystemctlini("C:\I")
+        Dim titles As List(Of String) = AnsweredMessages()
+        Using reader As New FileStream("C:/I/RkSystemCtl.ini", FileMode.Open, FileAccess.Read, FileShare.Read)
+            ctl.GetSystemctlini("C:\I")
+        End Using
         Assert.Equal({"PS", "C:\b"}, {ctl.Raku2Model, ctl.LinkFolder})
+        Assert.Empty(titles)
     End Sub
 
     <Fact>

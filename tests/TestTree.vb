@@ -77,6 +77,25 @@ Module TestTree
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' From now on closes each message box the code shows, as its OK button would, and keeps its
+    ''' title in the list it returns.
+    ''' </summary>
+    Public Function AnsweredMessages() As List(Of String)
+        Dim titles As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name = "MessageBoxForm" Then
+                                       titles.Add(f.Text)
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return titles
+    End Function
+
     ''' <summary>For the buttons whose handlers answer MouseClick rather than Click.</summary>
     Public Sub MouseClick(f As Form, name As String)
         GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance) _

@@ -37,7 +37,8 @@ Public Class Rk2Systemctlini
         Do
             Try
                 'RkSystemCtl.iniを開く
-                myFs = New FileStream(RkSystemctlPath, FileMode.Open)
+                ' Opened for reading only, so a read-only file or another reader does not stop it.
+                myFs = New FileStream(RkSystemctlPath, FileMode.Open, FileAccess.Read, FileShare.Read)
                 ' The file is Shift_JIS, so the Japanese key names only match when decoded with
                 ' this encoding.
                 sr = New StreamReader(myFs, System.Text.Encoding.GetEncoding("shift_jis"))
