@@ -35,6 +35,9 @@ Public Class Rk2GetRaku2InfoTests
         Assert.Equal({"S", "T"}, info.SyokoNamelist)
         info.GetCabinetNamelist("S", result)
         Assert.Equal(21, result)
+        WriteIni("C:/L/S/Folder.ini", "[Folder]", "NameList=")
+        info.GetCabinetNamelist("S", result)
+        Assert.Equal(23, result)
         info.GetBinderinfo("S", "C", "B", result)
         Assert.Equal(40, result)
     End Sub

@@ -119,11 +119,13 @@ Public Class BinderInfoWindowTests
     Public Sub Job3_Annotation_ListsBindersWithTextContent_AndEachCheckWritesOnlyItsOwnErrors()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         File.Delete("C:/Raku2Link/総務/契約書/B03/B03.ini")
+        WriteIni("C:/Raku2Link/総務/規程/Folder.ini")
         Click(f, "btn_Annotation")
         Click(f, "btn_Annotation")
         Assert.Equal({"総務,契約書,""総務部"",B01"}, ReadCsv(DataFolder & "アノテーション情報.csv"))
-        Assert.Equal({"Rk2GetRaku2Info.GetBinderinfo,総務,契約書,B03,40"}, ReadCsv(DataFolder & "アノテーションチェックエラー.csv"))
-        Assert.Equal("アノテーションチェックでエラーが見つかりました 1件", Ctl(f, "ErrMsg1").Text)
+        Assert.Equal({"Rk2GetRaku2Info.GetBinderinfo,総務,契約書,B03,40", "Rk2GetRaku2Info.GetBinderNamelist,総務,規程,32"},
+                     ReadCsv(DataFolder & "アノテーションチェックエラー.csv"))
+        Assert.Equal("アノテーションチェックでエラーが見つかりました 2件", Ctl(f, "ErrMsg1").Text)
         f.Close()
     End Sub
 

@@ -142,7 +142,7 @@ Public Class Rk2GetRaku2Info
     '2-3-2.キャビネット名一覧取得処理
     '【処　理】
     Public Sub Stack_CabinetNamelist(ByVal CabinetiniPath As Object, _
-                                        ByVal Result As Object)
+                                        ByRef Result As Object)
         Dim Cabinetinilist As New List(Of String)
         Dim Cabinetnameres() As String
         Dim Cabinetnameres2 As String
@@ -192,6 +192,8 @@ Public Class Rk2GetRaku2Info
         '　引数のフォルダーが存在するどうかで分岐
         '1）フォルダの存在がない場合
         Result = 0
+        ' A new list, so a failure below leaves no names from the previous cabinet.
+        BinderNamelist = New List(Of String)
 
         If Syokoname = "" Then
             Result = 20
@@ -214,7 +216,7 @@ Public Class Rk2GetRaku2Info
     '2-4.バインダ名一覧取得処理
     '【処　理】
     Public Sub Stack_BinderNamelist(ByVal BinderiniPath As Object, _
-                                        ByVal Result As Object)
+                                        ByRef Result As Object)
         Dim Binderfoldinilist As New List(Of String)
         Dim BinderNamearray() As String
         Dim BinderNamename As String
