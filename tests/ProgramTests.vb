@@ -74,6 +74,7 @@ Public Class SettingsWindowTests
     <InlineData("", "C:\Raku2Link", "Data履歴格納フォルダが入力されていません")>
     <InlineData("C:\Rk2BinderInfo\Data", "", "楽2ライブラリリンクフォルダが入力されていません")>
     <InlineData("C:\Rk2BinderInfo\Data", "C:\NoLink", "楽2ライブラリリンクフォルダが存在しません")>
+    <InlineData("C:\Rk2BinderInfo\ini\RkSystemCtl.ini\Out", "C:\Raku2Link", "動作環境が設定されていません")>
     Public Sub Settings_Save_RefusesWrongInput_AndWritesNothing(dataFolder As String, linkFolder As String, message As String)
         NewRunFolder()
         LaySettings("CS")

@@ -236,6 +236,7 @@ Public Class frm_EvtSet
                             & vbCrLf & vbCrLf & "行番号　：" & ex.StackTrace _
                             & vbCrLf & vbCrLf & "プログラムの問題が考えられます。恐れ入りますが開発元にお問い合わせ願います。" _
                             , "Get_SystemCommon", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ContinueFlg = "NG"
 
         End Try
 
@@ -471,16 +472,15 @@ Public Class frm_EvtSet
 
         '   ･･････････････････････････ 各フォルダーの存在保証   ･･････････････････････････
 
-        '   "移行データ格納フォルダー"の存在保証
-        If Not Directory.Exists(txb_DataFolder.Text) Then
-            ' This runs outside the Try, so a failure to create the folder raises out of
-            ' Check_inputParam to its caller.
-            System.IO.Directory.CreateDirectory(txb_DataFolder.Text)
-        End If
-
-        '   入力された各フォルダーの消息チェック（トグルにセットされたフォルダーは判定済）
+        ' A folder that cannot be created ends in the Catch below, which shows its message.
         Try
 
+            '   "移行データ格納フォルダー"の存在保証
+            If Not Directory.Exists(txb_DataFolder.Text) Then
+                System.IO.Directory.CreateDirectory(txb_DataFolder.Text)
+            End If
+
+            '   入力された各フォルダーの消息チェック（トグルにセットされたフォルダーは判定済）
             If Not Directory.Exists(txb_DataFolder.Text) Then
                 ErrMsg1.Text = "移行データ格納フォルダが存在しません"
             End If
