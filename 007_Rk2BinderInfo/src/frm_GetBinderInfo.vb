@@ -110,6 +110,8 @@ Public Class frm_GetBinderInfo
         lb_AllBinderInfo.Text = "バインダ情報を取得中です。"
         Application.DoEvents()
         RkPut2AllBinderinfo.Rk2PutAllBinderTable(RkSysComPath, Rk2LinkFolderPath, Result)
+        ' GetBinderInfo reads the rewritten file again instead of the rows it kept.
+        BinderInflist = New List(Of String)
         ' On failure this returns before reading the CSV, so the batch-mode check does not run.
         If Result <> 0 Then
             ErrMsg1.Text = "バインダ情報の取得でエラーが発生しました Result=" & Result.ToString
@@ -613,6 +615,11 @@ Public Class frm_GetBinderInfo
             ErrMsg1.Text = "バインダ情報ファイルが存在していないため処理できません"
             Exit Sub
         End If
+        ' The checks below read IndexInfo, which インデックス情報出力 makes.
+        If Not Directory.Exists(System_Data_Folder.Replace("Data", "IndexInfo")) Then
+            ErrMsg1.Text = "インデックス情報が存在していないため処理できません"
+            Exit Sub
+        End If
 
         PBar_BinderCheck.Minimum = 0
         ' Nine stages, matching the Value updates below.
@@ -868,7 +875,7 @@ Public Class frm_GetBinderInfo
             tagIndexInfolist = New List(Of String)
             For m = 0 To IndexInfo.Count - 1
                 ItemList = IndexInfo(m).Split(",")
-                If ItemList.Length > 10 Then
+                If ItemList.Length > 11 Then
                     tagIndexInfolist.Add(ItemList(11))
                 End If
             Next
@@ -1180,6 +1187,10 @@ Public Class frm_GetBinderInfo
                 Dim iniPath As String
                 SetBinderName(Filelist(l), BinderName)
                 GetBinderInfo(BinderName, BinderInflist, BinderInfo, Result)
+                ' An index file whose binder is not in バインダ情報ファイル.csv is skipped.
+                If Result <> 0 Then
+                    Continue For
+                End If
                 Dim ItemList As String() = BinderInfo.Split(",")
                 ' Builds the path Link\書庫\キャビネット\B\B.ini from fields 0, 1 and 4. For example, S, C
                 ' and B01 give Link\S\C\B01\B01.ini.
@@ -1263,7 +1274,7 @@ Public Class frm_GetBinderInfo
     ''' Looks up one binder row by exact match on field 4 (the binder folder name) and returns the
     ''' first match. Result stays 3 if an exception is swallowed, becomes 0 when found and 9 when no
     ''' row matches. The list is loaded from バインダ情報ファイル.csv only while it is empty, so it acts as a
-    ''' form-level cache. A file regenerated later in the same session is not reread.
+    ''' form-level cache, which 全バインダ情報出力 empties when it rewrites the file.
     ''' </summary>
     Public Sub GetBinderInfo(ByRef BinderName As String, ByRef BinderInflist As List(Of String), ByRef BinderInfo As String, ByRef Result As Integer)
 
