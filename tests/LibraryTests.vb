@@ -148,7 +148,7 @@ Public Class ReportPartsTests
         LaySettings("PS")
         WriteIni("C:/Raku2Link/Folder.ini", "[Folder]", "NameList=S")
         WriteIni("C:/Raku2Link/S/Folder.ini", "[Folder]", "NameList=C")
-        WriteIni("C:/Raku2Link/S/C/Folder.ini", "[Folder]", "NameList=B1,B2")
+        WriteIni("C:/Raku2Link/S/C/Folder.ini", "[Folder]", "NameList=B0,B1,B2")
         WriteIni("C:/Raku2Link/S/C/B1/B1.ini", "[BinderInfo]", "Title=""A" & Chr(24) & Chr(25) & "B""")
         WriteIni("C:/Raku2Link/S/C/B2/B2.ini", "[BinderInfo]", "Title=""A" & Chr(24) & "B""")
         Dim t As New Rk2PutAllBinderInfo.Rk2PutAllBinderInfo
@@ -158,6 +158,12 @@ Public Class ReportPartsTests
         Dim rows As String() = ReadCsv(DataFolder & "バインダ情報ファイル.csv")
         Assert.Equal({"A", "B", "\S\C\B1\B1.pdf"}, {rows(0).Split(","c)(2), rows(0).Split(","c)(3), rows(0).Split(","c)(15)})
         Assert.Equal({"A" & Chr(24) & "B", ""}, {rows(1).Split(","c)(2), rows(1).Split(","c)(3)})
+
+        Dim titles As List(Of String) = AnsweredMessages()
+        WriteIni("C:/Raku2Link/S/C/Folder.ini", "[Folder]", "PosList=1")
+        t.Rk2PutAllBinderTable(RkSysComPath, "C:\Raku2Link", result)
+        Assert.Equal(51, result)
+        Assert.Equal({"Rk2CrtAllBinderTable Get_Binder_ini"}, titles)
     End Sub
 
     <Theory>

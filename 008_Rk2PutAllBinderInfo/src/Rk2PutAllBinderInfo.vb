@@ -299,6 +299,7 @@ Public Class Rk2PutAllBinderInfo
             sr.Dispose()
 
         Catch ex As Exception
+            sr.Close()
             MsgBox("Get_SyokoFolder_iniの格納処理でエラーが発生しました。" & vbCrLf &
                     "エラー内容：" & ex.Message & vbCrLf &
                     "行番号　：" & ex.StackTrace & vbCrLf &
@@ -368,6 +369,7 @@ Public Class Rk2PutAllBinderInfo
                         "エラーの対処を行ってから再度実行してください",
                         MsgBoxStyle.Critical,
                         "Rk2CrtAllBinderTable Get_CabinetFolder_ini")
+                    Result = 30
                     Exit Sub
                 End If
                 System.Threading.Thread.Sleep(3000)
@@ -398,6 +400,7 @@ Public Class Rk2PutAllBinderInfo
             sr.Dispose()
 
         Catch ex As Exception
+            sr.Close()
             MsgBox("Get_CabinetFolder_iniの格納処理でエラーが発生しました。" & vbCrLf &
                     "エラー内容：" & ex.Message & vbCrLf &
                     "行番号　：" & ex.StackTrace & vbCrLf &
@@ -442,7 +445,7 @@ Public Class Rk2PutAllBinderInfo
     ''' Reads link\storage\cabinet\Folder.ini. The list is reset first, so a missing file yields
     ''' no binders for this cabinet.
     ''' </summary>
-    Public Sub Get_BinderFolder_ini(ByRef i As Object, ByRef J As Object, ByRef CabinetName As Object, Result As Object)
+    Public Sub Get_BinderFolder_ini(ByRef i As Object, ByRef J As Object, ByRef CabinetName As Object, ByRef Result As Object)
         Dim fs As IO.FileStream
         Dim sr As IO.StreamReader = Nothing
         Dim line As String
@@ -500,6 +503,7 @@ Public Class Rk2PutAllBinderInfo
             sr.Dispose()
 
         Catch ex As Exception
+            sr.Close()
             MsgBox("Get_BinderFolder_iniの格納処理でエラーが発生しました。" & vbCrLf &
                     "エラー内容：" & ex.Message & vbCrLf &
                     "行番号　：" & ex.StackTrace & vbCrLf &
@@ -539,10 +543,9 @@ Public Class Rk2PutAllBinderInfo
 
     ''' <summary>
     ''' Each binder lives in a folder of its own name that holds &lt;name&gt;.ini, e.g.
-    ''' C:\L\S1\C1\B1\B1.ini. A missing ini ends the method, so later binders in this cabinet
-    ''' are not read.
+    ''' C:\L\S1\C1\B1\B1.ini. A binder whose ini is missing is skipped, and gets no row.
     ''' </summary>
-    Public Sub Get_Binder_Title(ByRef i As Object, ByRef j As Object, ByVal Result As Object)
+    Public Sub Get_Binder_Title(ByRef i As Object, ByRef j As Object, ByRef Result As Object)
         Dim ini_Path As String
         Dim fs As IO.FileStream
         Dim sr As IO.StreamReader
@@ -558,7 +561,7 @@ Public Class Rk2PutAllBinderInfo
                             & "\" & BinderName_TBL(i, j, k) & "\" & BinderName_TBL(i, j, k) & ".ini"
                     ' Kept as a full path here; Put_AllCrtTable makes it relative to the link
                     ' folder.
-                    BinderPdf_TBL(i, j, k) = ini_Path.Replace("ini", "pdf")    'pdf格納フルパス。後で使う
+                    BinderPdf_TBL(i, j, k) = IO.Path.ChangeExtension(ini_Path, "pdf")    'pdf格納フルパス。後で使う
                 Catch ex As Exception
                     MsgBox("Get_Binder_Titleの編集処理でエラーが発生しました。" & vbCrLf &
                     "エラー内容：" & ex.Message & vbCrLf &
@@ -568,9 +571,9 @@ Public Class Rk2PutAllBinderInfo
                     "Rk2CrtAllBinderTable Get_Binder_Title")
                     Result = 70
                 End Try
-                'バインダが存在していなければ終了
+                'バインダが存在していなければ次のバインダへ
                 If Not System.IO.File.Exists(ini_Path) Then
-                    Exit Sub
+                    Continue For
                 End If
                 Retry = 0
                 While (True)
@@ -672,6 +675,7 @@ Public Class Rk2PutAllBinderInfo
                     sr.Dispose()
 
                 Catch ex As Exception
+                    sr.Close()
                     MsgBox("Get_Binder_Titleのタイトル名取得処理でエラーが発生しました。" & vbCrLf &
                             "エラー内容：" & ex.Message & vbCrLf &
                             "行番号　：" & ex.StackTrace & vbCrLf &
