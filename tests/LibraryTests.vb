@@ -166,6 +166,17 @@ Public Class ReportPartsTests
         Assert.Equal({"Rk2CrtAllBinderTable Get_Binder_ini"}, titles)
     End Sub
 
+    <Fact>
+    Public Sub BinderInfoTable_FromSortedRows_GivesEachAreaItsCabinets_AndEachCabinetItsTitles()
+        Dim t As New Rk2PutAllBinderInfo.Rk2PutAllBinderInfo
+        t.clear_BinderInfoTable()
+        t.Stack_BinderInfoTable(New List(Of String) From {"S1,C1,T1", "S1,C1,T2", "S1,C2,T3", "S2,C3,T4"})
+        Assert.Equal({"S1", "S2"}, {t.SyokoName_TBL(0), t.SyokoName_TBL(1)})
+        Assert.Equal({"C1", "C2", "C3"}, {t.CabinetName_TBL(0, 0), t.CabinetName_TBL(0, 1), t.CabinetName_TBL(1, 0)})
+        Assert.Equal({"T1", "T2", "T3", "T4"},
+                     {t.BinderTitle_TBL(0, 0, 0), t.BinderTitle_TBL(0, 0, 1), t.BinderTitle_TBL(0, 1, 0), t.BinderTitle_TBL(1, 0, 0)})
+    End Sub
+
     <Theory>
     <InlineData("総務部", "Nothing")>
     <InlineData("a/b c", "/")>

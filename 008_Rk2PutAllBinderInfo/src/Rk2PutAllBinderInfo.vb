@@ -884,8 +884,11 @@ Public Class Rk2PutAllBinderInfo
                     k = k + 1
                 End If
             Else
+                ' The first row of the next storage area gives its first cabinet.
                 i = i + 1
-                k = 0
+                CabinetName_TBL(i, 0) = strArray(1)
+                Pre_CabinetName = strArray(1)
+                k = 1
             End If
         Next
         BindeTitleList = New List(Of String)
@@ -900,8 +903,10 @@ Public Class Rk2PutAllBinderInfo
 
     Public Sub Stack_BinderTitlelist(ByVal Syokoname, ByVal CabinetName, ByVal BinderTitle)
         Dim i, j As Integer
-        Dim SyokoIndex As Integer
-        Dim CabinetIndex As Integer
+        ' The cabinet of the previous call: its titles stay in BindeTitleList until the
+        ' sorted rows move on to another cabinet.
+        Static SyokoIndex As Integer
+        Static CabinetIndex As Integer
         Dim EndSearch As Boolean = False
 
         ' 19 and 79 are MaxSyoko - 1 and MaxCabinet - 1; they must change together with those
@@ -912,12 +917,15 @@ Public Class Rk2PutAllBinderInfo
                     For j = 0 To 79
                         If CabinetName_TBL(i, j) <> "" Then
                             If CabinetName_TBL(i, j) = CabinetName Then
+                                If i <> SyokoIndex OrElse j <> CabinetIndex Then
+                                    BindeTitleList.Clear()
+                                End If
                                 BindeTitleList.Add(BinderTitle)
                                 SyokoIndex = i
                                 CabinetIndex = j
+                                EndSearch = True
+                                Exit For
                             End If
-                            EndSearch = True
-                            Exit For
                         Else
                             BindeTitleList.Clear()
                         End If
@@ -929,9 +937,8 @@ Public Class Rk2PutAllBinderInfo
             End If
         Next
         For i = 0 To BindeTitleList.Count - 1
-            BinderTitle_TBL(SyokoIndex, CabinetIndex, i) = BinderTitle(i)
+            BinderTitle_TBL(SyokoIndex, CabinetIndex, i) = BindeTitleList(i)
         Next
-        BindeTitleList.Clear()
     End Sub
 
 End Class
