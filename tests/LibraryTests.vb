@@ -95,10 +95,12 @@ Public Class SettingsIniTests
         common.RkSystemCommon("C:\I")
         Assert.Equal({"C:\I", "C:\Data", """k"""}, {common.Rk2ini, common.Rk2Data, common.Rk2license})
         Dim ctl As New Rk2Systemctlini.Rk2Systemctlini
-        Dim titles As List(Of String) = AnsweredMessages()
-        Using reader As New FileStream("C:/I/RkSystemCtl.ini", FileMode.Open, FileAccess.Read, FileShare.Read)
-            ctl.GetSystemctlini("C:\I")
-        End Using
+        Dim titles As List(Of String) = AnsweredMessages(
+            Sub()
+                Using reader As New FileStream("C:/I/RkSystemCtl.ini", FileMode.Open, FileAccess.Read, FileShare.Read)
+                    ctl.GetSystemctlini("C:\I")
+                End Using
+            End Sub)
         Assert.Equal({"PS", "C:\b"}, {ctl.Raku2Model, ctl.LinkFolder})
         Assert.Empty(titles)
     End Sub
@@ -159,9 +161,8 @@ Public Class ReportPartsTests
         Assert.Equal({"A", "B", "\S\C\B1\B1.pdf"}, {rows(0).Split(","c)(2), rows(0).Split(","c)(3), rows(0).Split(","c)(15)})
         Assert.Equal({"A" & Chr(24) & "B", ""}, {rows(1).Split(","c)(2), rows(1).Split(","c)(3)})
 
-        Dim titles As List(Of String) = AnsweredMessages()
         WriteIni("C:/Raku2Link/S/C/Folder.ini", "[Folder]", "PosList=1")
-        t.Rk2PutAllBinderTable(RkSysComPath, "C:\Raku2Link", result)
+        Dim titles As List(Of String) = AnsweredMessages(Sub() t.Rk2PutAllBinderTable(RkSysComPath, "C:\Raku2Link", result))
         Assert.Equal(51, result)
         Assert.Equal({"Rk2CrtAllBinderTable Get_Binder_ini"}, titles)
     End Sub

@@ -170,9 +170,7 @@ Public Class BinderInfoWindowTests
         Click(f, "btn_PutPageInfo")
         ' An index file of a binder that バインダ情報ファイル.csv does not hold, with an eleven-field row.
         WriteIni("C:/Rk2BinderInfo/IndexInfo/総務_規程_X__B_06_インデックス情報.csv", "Page1,2,A,255,0,0,30,10,,,")
-        Dim titles As List(Of String) = AnsweredMessages()
-        Click(f, "btn_BinderCheck")
-        Assert.Empty(titles)
+        Assert.Empty(AnsweredMessages(Sub() Click(f, "btn_BinderCheck")))
         Dim b01 As String = ReadCsv(DataFolder & "バインダ情報ファイル.csv")(0)
         Dim b05 As String = ReadCsv(DataFolder & "バインダ情報ファイル.csv")(4)
         Assert.Equal({"総務,契約書,議事録,,1,1,総務部,山田,2024/04/01", "総務,契約書,議事録,,1,2,総務部,山田,2024/04/01"},

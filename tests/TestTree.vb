@@ -78,21 +78,23 @@ Module TestTree
     End Sub
 
     ''' <summary>
-    ''' From now on closes each message box the code shows, as its OK button would, and keeps its
-    ''' title in the list it returns.
+    ''' Runs the action, closing each message box that it shows as its OK button would, and gives
+    ''' the titles of those boxes.
     ''' </summary>
-    Public Function AnsweredMessages() As List(Of String)
+    Public Function AnsweredMessages(action As Action) As List(Of String)
         Dim titles As New List(Of String)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.GetType().Name = "MessageBoxForm" Then
-                                       titles.Add(f.Text)
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.GetType().Name = "MessageBoxForm" Then
+                                           titles.Add(f.Text)
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
         Return titles
     End Function
 
