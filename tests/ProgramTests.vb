@@ -150,14 +150,16 @@ Public Class BinderInfoWindowTests
     Public Sub Job3_PutPageInfo_WritesIndexAndContentsCsvPerBinder()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         WriteIni("C:/Rk2BinderInfo/ContentsInfo/old_目次情報.csv", "x")
+        WriteIni("C:/Raku2Link/総務/規程/Folder.ini", "[Folder]", "NameList=B05,pdf06")
+        WriteIni("C:/Raku2Link/総務/規程/pdf06/pdf06.ini", "[BinderInfo]", "Title=""様式""")
         Click(f, "btn_AllBinderInfo")
         Click(f, "btn_PutPageInfo")
         Assert.Equal({"Page1,2,第1章,255,0,0,30,10,,,,総則", "Page3,2,第2章,255,0,0,30,30,,,,総則"},
                      ReadCsv("C:/Rk2BinderInfo/IndexInfo/総務_契約書_契約書_2024年度_B01_インデックス情報.csv"))
         Assert.Equal({"Page2,0,2,,,,,,""条文""", "Page4,0,4,,,,,,""附則"""},
                      ReadCsv("C:/Rk2BinderInfo/ContentsInfo/総務_契約書_契約書_2024年度_B01_目次情報.csv"))
-        Assert.Equal(5, Directory.GetFiles("C:/Rk2BinderInfo/ContentsInfo").Length)
-        Assert.Equal("インデックス情報をIndexInfoフォルダに出力しました 5件", Ctl(f, "lb_IndexInfo").Text)
+        Assert.Equal(6, Directory.GetFiles("C:/Rk2BinderInfo/ContentsInfo").Length)
+        Assert.Equal("インデックス情報をIndexInfoフォルダに出力しました 6件", Ctl(f, "lb_IndexInfo").Text)
         f.Close()
     End Sub
 

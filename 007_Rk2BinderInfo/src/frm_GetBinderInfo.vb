@@ -450,7 +450,7 @@ Public Class frm_GetBinderInfo
             A = BinderInfolist(l).Split(",")
 
             'バインダiniへのファイルパスを作成する
-            iniPath = Rk2LinkFolderPath & "\" & A(15).Replace("pdf", "ini")
+            iniPath = Rk2LinkFolderPath & "\" & Path.ChangeExtension(A(15), "ini")
             If Not File.Exists(iniPath) Then
                 ErrMsg1.Text = "バインダ.iniが存在していません"
                 Exit Sub
@@ -465,7 +465,7 @@ Public Class frm_GetBinderInfo
             ' The key is fields 0–4 joined by "_". For example, S, C, T1, T2 and B01 give
             ' "S_C_T1_T2_B01".
             sIndex = A(0) & "_" & A(1) & "_" & A(2) & "_" & A(3) & "_" & A(4)
-            iniPath = Rk2LinkFolderPath & "\" & A(15).Replace("pdf", "ini")
+            iniPath = Rk2LinkFolderPath & "\" & Path.ChangeExtension(A(15), "ini")
             PBar_IndexInfo.Value = k
             Application.DoEvents()
             Rk2PutBinderInfo.PutPageInfo(System_Data_Folder, sIndex, iniPath)
