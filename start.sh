@@ -11,4 +11,4 @@ mkdir -p "run/C:/Program Files (x86)/PFU/Raku2ENT"
 cp stubs/Raku2Lib.ini "run/C:/Program Files (x86)/PFU/Raku2ENT/"
 [ -d run/C:/Raku2Link ] || cp -r stubs/Raku2Link run/C:/
 cd run
-LD_PRELOAD="$PWD/../stubs/winpath/winpath.so" exec mono ../007_Rk2BinderInfo/src/bin/Debug/net48/Rk2BinderInfo.exe
+LD_PRELOAD="$PWD/../stubs/winpath/winpath.so" exec mono ../src/Rk2BinderInfo/bin/Debug/net48/Rk2BinderInfo.exe
