@@ -648,7 +648,7 @@ Public Class frm_EvtSet
 
     '   ･････････････････････････楽２パーソナルは未サポートのため楽２クラサバを固定的に設定する  ･･･････････････････
 
-    Private Sub ｒｂｔ_Rk2PS_CheckedChanged(sender As Object, e As EventArgs) Handles rbt_Rk2PS.CheckedChanged
+    Private Sub rbt_Rk2PS_CheckedChanged(sender As Object, e As EventArgs) Handles rbt_Rk2PS.CheckedChanged
 
         ' Checking CS unchecks PS, which raises this handler again with Checked False. That is why
         ' it does not loop.
