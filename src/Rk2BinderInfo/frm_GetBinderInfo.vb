@@ -3,9 +3,9 @@ Public Class frm_GetBinderInfo
     Public syscommon As New Rk2Systemcommon.Rk2Systemcommon
     Public ctlini As New Rk2Systemctlini.Rk2Systemctlini
     Public Master As New StackMasterlist.StackMasterlist
-    Public Rk2PutBinderInfo As New Rk2PutPageInfo.Rk2PutPageInfo
+    Public Rk2PutPageInfo As New Global.Rk2PutPageInfo.Rk2PutPageInfo
     Public Rk2GetRaku2Info As New Global.Rk2GetRaku2Info.Rk2GetRaku2Info
-    Public RkPut2AllBinderinfo As New Rk2PutAllBinderInfo.Rk2PutAllBinderInfo
+    Public Rk2PutAllBinderInfo As New Global.Rk2PutAllBinderInfo.Rk2PutAllBinderInfo
     Public Putlist As New PutMasterlist.PutMasterlist
     Public Rk2GetPos As New Global.Rk2GetPos.Rk2GetPos
     Public GetBinderTitle As New Rk2GetBinderTitle.Rk2GetBinderTitle
@@ -109,7 +109,7 @@ Public Class frm_GetBinderInfo
         fileDelete()
         lb_AllBinderInfo.Text = "バインダ情報を取得中です。"
         Application.DoEvents()
-        RkPut2AllBinderinfo.Rk2PutAllBinderTable(RkSysComPath, Rk2LinkFolderPath, Result)
+        Rk2PutAllBinderInfo.Rk2PutAllBinderTable(RkSysComPath, Rk2LinkFolderPath, Result)
         ' GetBinderInfo reads the rewritten file again instead of the rows it kept.
         BinderInflist = New List(Of String)
         ' On failure this returns before reading the CSV, so the batch-mode check does not run.
@@ -213,7 +213,7 @@ Public Class frm_GetBinderInfo
         ' fills completely at the end.
         PBar_Annotation.Maximum = SyokoNamelist.Count
         Dim EditInfo As List(Of String) = New List(Of String)
-        Dim AnumacyuList As List(Of String) = New List(Of String)
+        Dim AnnotationList As List(Of String) = New List(Of String)
         For l = 0 To SyokoNamelist.Count - 1
             PBar_Annotation.Value = l
             Dim CabinetNameList As List(Of String) = New List(Of String)
@@ -255,7 +255,7 @@ Public Class frm_GetBinderInfo
                         If Result <> 0 Then
                             Errlist.Add("Rk2GetRaku2Info.GetBinderinfo," & SyokoNamelist(l) & "," & CabinetNameList(i) & "," & BinderNamelist(j) & "," & Result)
                         End If
-                        AnumacyuList.Add(SyokoNamelist(l) & "," & CabinetNameList(i) & "," & Rk2GetRaku2Info.Department & "," & BinderNamelist(j))
+                        AnnotationList.Add(SyokoNamelist(l) & "," & CabinetNameList(i) & "," & Rk2GetRaku2Info.Department & "," & BinderNamelist(j))
                     End If
                 Next
             Next
@@ -272,12 +272,12 @@ Public Class frm_GetBinderInfo
 
         End Try
 
-        If AnumacyuList.Count = 0 Then
+        If AnnotationList.Count = 0 Then
             lb_Annotation.Text = "アノテーションを含むバインダは見つかりませんでした　→　OK"
         Else
             FilePath = System_Data_Folder & "\アノテーション情報.csv"
-            Putlist.PutDBlist(FilePath, AnumacyuList)
-            lb_Annotation.Text = "アノテーションを含むバインダが存在します。 アノテーション情報.csv件数 " + AnumacyuList.Count.ToString + "件"
+            Putlist.PutDBlist(FilePath, AnnotationList)
+            lb_Annotation.Text = "アノテーションを含むバインダが存在します。 アノテーション情報.csv件数 " + AnnotationList.Count.ToString + "件"
         End If
 
         Try
@@ -414,7 +414,6 @@ Public Class frm_GetBinderInfo
         Dim A() As String
         Dim iniPath As String
         Dim sIndex As String
-        Dim IndexInfo As String
         Dim IndexInfoFolder As String
         Dim ContentFolder As String
         'アプリケーションのカレントディレクトリを取得する
@@ -468,7 +467,7 @@ Public Class frm_GetBinderInfo
             iniPath = Rk2LinkFolderPath & "\" & Path.ChangeExtension(A(15), "ini")
             PBar_IndexInfo.Value = k
             Application.DoEvents()
-            Rk2PutBinderInfo.PutPageInfo(System_Data_Folder, sIndex, iniPath)
+            Rk2PutPageInfo.PutPageInfo(System_Data_Folder, sIndex, iniPath)
         Next
         PBar_IndexInfo.Value = BinderInfolist.Count
         lb_IndexInfo.Text = "インデックス情報をIndexInfoフォルダに出力しました " + BinderInfolist.Count.ToString + "件"
@@ -486,11 +485,11 @@ Public Class frm_GetBinderInfo
         Master.StackDBlist(FilePath, TargetBinderInfolist)
 
         Dim ItemList As String()
-        Dim BinderName, SyokoName, CabinetName, BinderPos As String
+        Dim CabinetName, SyokoName, Title1, Title2 As String
         Dim BinderFolderName As String = ""
-        BinderName = ""
         CabinetName = ""
-        BinderPos = ""
+        Title1 = ""
+        Title2 = ""
         Dim BinderErrlist As List(Of String) = New List(Of String)
         Dim Posindexlist As List(Of String) = New List(Of String)
         Dim iPage, iNum, iBinderNo, iRet As Integer
@@ -500,18 +499,18 @@ Public Class frm_GetBinderInfo
             ItemList = targetinfo.Split(",")
 
             SyokoName = ItemList(0)
-            BinderName = ItemList(1)
-            CabinetName = ItemList(2)
-            BinderPos = ItemList(3)
+            CabinetName = ItemList(1)
+            Title1 = ItemList(2)
+            Title2 = ItemList(3)
             Rk2GetPos.Rk2GetBinderName(System_Data_Folder, SyokoName,
-                    BinderName, CabinetName, BinderPos, BinderFolderName)
+                    CabinetName, Title1, Title2, BinderFolderName)
             ' A binder whose folder cannot be resolved is skipped and does not get a position.
             If BinderFolderName = "" Then
-                BinderErrlist.Add(SyokoName & "," & BinderName & "," & CabinetName & "," & BinderPos)
+                BinderErrlist.Add(SyokoName & "," & CabinetName & "," & Title1 & "," & Title2)
                 Continue For
             End If
 
-            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
+            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, CabinetName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
 
             ' The position (page, number, binder number) is prefixed to each row. This lets rows
             ' be compared on their first three fields in OmitDaburi.
@@ -524,17 +523,17 @@ Public Class frm_GetBinderInfo
             targetinfo = TargetBinderInfolist(l)
             ItemList = targetinfo.Split(",")
             SyokoName = ItemList(0)
-            BinderName = ItemList(1)
-            CabinetName = ItemList(2)
-            BinderPos = ItemList(3)
+            CabinetName = ItemList(1)
+            Title1 = ItemList(2)
+            Title2 = ItemList(3)
             Rk2GetPos.Rk2GetBinderName(System_Data_Folder, SyokoName,
-                    BinderName, CabinetName, BinderPos, BinderFolderName)
+                    CabinetName, Title1, Title2, BinderFolderName)
             If BinderFolderName = "" Then
-                BinderErrlist.Add(SyokoName & "," & BinderName & "," & CabinetName & "," & BinderPos)
+                BinderErrlist.Add(SyokoName & "," & CabinetName & "," & Title1 & "," & Title2)
                 Continue For
             End If
 
-            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, BinderName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
+            Rk2GetPos.GetPos(Rk2LinkFolderPath, SyokoName, CabinetName, BinderFolderName, iPage, iNum, iBinderNo, iRet)
 
             PosNonIndexBinderlist.Add(iPage & "," & iNum & "," & iBinderNo & "," & TargetBinderInfolist(l))
         Next
@@ -735,13 +734,11 @@ Public Class frm_GetBinderInfo
         'インデックス情報に禁則文字が含まれていなかチェック
         Dim ItemList As String()
         Dim PosBinderNamelist As List(Of String)
-        Dim ErrPutlist As List(Of String)
         'バインダ使用制限文字チェック
         Dim errMsg As String
         Dim chkstr, bufstr, bufstrlist() As String
         Dim IndexName As String
         Dim FilePath As String
-        Dim indexQty As Integer
         chkstr = ""
         PosBinderNamelist = New List(Of String)
         For l = 0 To BinderInfolist.Count - 1
@@ -940,9 +937,9 @@ Public Class frm_GetBinderInfo
 
         Dim fname, iniName As String
         Dim chkparamlist As List(Of String) = New List(Of String)
-        Dim Title1, TItle2, EmptyBinderFlag, FirstindexFlag As String
+        Dim Title1, Title2, EmptyBinderFlag, FirstindexFlag As String
         Title1 = ""
-        TItle2 = ""
+        Title2 = ""
         EmptyBinderFlag = ""
         FirstindexFlag = ""
         Dim EmptyBinderlist As List(Of String) = New List(Of String)
@@ -954,7 +951,7 @@ Public Class frm_GetBinderInfo
 
                 Dim inifilePath As String = iniName
                 Master.StackDBlist(inifilePath, chkparamlist)
-                ページの先頭にインデックス有無チェック(chkparamlist, Title1, TItle2, EmptyBinderFlag, FirstindexFlag)
+                ページの先頭にインデックス有無チェック(chkparamlist, Title1, Title2, EmptyBinderFlag, FirstindexFlag)
                 ' EmptyBinderFlag "0" means the ini has no [PageInfo] line. In that case
                 ' FirstindexFlag comes back as "", so an empty binder is never also reported as
                 ' missing a first-page index.
@@ -1068,14 +1065,14 @@ Public Class frm_GetBinderInfo
             ErrMsg1.Text = "Rk2GetRaku2Info.GetBinderinfo Result=" & Result.ToString
             Exit Sub
         End If
-        Dim Title, Department, Manager, BinderDate, MaxUploadPage, BackColor, pageMode, Level, FilePageMode, Direction, PageTotal, Keyword1 As String
+        Dim Title, Department, Manager, BinderDate, MaxUploadPage, BackColor, Label, FilePageMode, Direction, PageTotal, Keyword1 As String
         Title = Rk2GetRaku2Info.Title
         Department = Rk2GetRaku2Info.Department
         Manager = Rk2GetRaku2Info.Manager
         BinderDate = Rk2GetRaku2Info.BinderDate
         MaxUploadPage = Rk2GetRaku2Info.MaxUploadPage
         BackColor = Rk2GetRaku2Info.BackColor
-        Level = Rk2GetRaku2Info.Label
+        Label = Rk2GetRaku2Info.Label
         FilePageMode = Rk2GetRaku2Info.FilePageMode
         Direction = Rk2GetRaku2Info.Direction
         PageTotal = Rk2GetRaku2Info.PageTotal
@@ -1113,7 +1110,7 @@ Public Class frm_GetBinderInfo
         End Select
         Dim bufv As String
         ' This 15-column order is the layout of 空バインダリスト.csv and バインダの先頭にインデックスが無いリスト.csv.
-        bufv = Syokoname & "," & Cabinetname & "," & buf1 & "," & Title2 & "," & Binadername & "," & BackColor1 & "," & Level & "," & FilePageMode & "," & Direction & "," & Department & "," & Manager & "," & BinderDate & "," & MaxUploadPage & "," & PageTotal & "," & Keyword1
+        bufv = Syokoname & "," & Cabinetname & "," & buf1 & "," & Title2 & "," & Binadername & "," & BackColor1 & "," & Label & "," & FilePageMode & "," & Direction & "," & Department & "," & Manager & "," & BinderDate & "," & MaxUploadPage & "," & PageTotal & "," & Keyword1
         PutFilelist.Add(bufv)
     End Sub
 
