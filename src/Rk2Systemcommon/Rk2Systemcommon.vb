@@ -17,18 +17,15 @@ Public Class Rk2Systemcommon
 
     Public Sub RkSystemCommon(ByVal RkSysComPath As String)
 
-        Dim strBuf As New System.Text.StringBuilder
         Dim fileData As String
         Dim RkSysCometc As String
 
         Dim fs As FileStream
         Dim sr As StreamReader = Nothing
         Dim iValue As Integer
-        Dim ilen2 As Integer
 
         Dim linedata As String
         Dim line As List(Of String)
-        Dim itate As Integer
         Dim yoko As Integer
         Dim ilen As Integer
         Const SleepTime As Integer = 3000 '処理を停止する時間（ミリ秒）
