@@ -141,8 +141,8 @@ Public Class Rk2GetRaku2Info
 
     '2-3-2.キャビネット名一覧取得処理
     '【処　理】
-    Public Sub Stack_CabinetNamelist(ByVal CabinetiniPath As Object, _
-                                        ByRef Result As Object)
+    Public Sub Stack_CabinetNamelist(ByVal CabinetiniPath As String, _
+                                        ByRef Result As Integer)
         Dim Cabinetinilist As New List(Of String)
         Dim Cabinetnameres() As String
         Dim Cabinetnameres2 As String
@@ -150,7 +150,7 @@ Public Class Rk2GetRaku2Info
         Dim iii As Integer
         Result = 0
 
-        Master.StackDBlist(CStr(CabinetiniPath), Cabinetinilist)
+        Master.StackDBlist(CabinetiniPath, Cabinetinilist)
         If Cabinetinilist.Count = 0 Then
             Result = 22
             Exit Sub
@@ -215,8 +215,8 @@ Public Class Rk2GetRaku2Info
 
     '2-4.バインダ名一覧取得処理
     '【処　理】
-    Public Sub Stack_BinderNamelist(ByVal BinderiniPath As Object, _
-                                        ByRef Result As Object)
+    Public Sub Stack_BinderNamelist(ByVal BinderiniPath As String, _
+                                        ByRef Result As Integer)
         Dim Binderfoldinilist As New List(Of String)
         Dim BinderNamearray() As String
         Dim BinderNamename As String
@@ -228,7 +228,7 @@ Public Class Rk2GetRaku2Info
         '５．バインダ名一覧の作成
         '　　Folder.iniのNameList=の値のリストより１バインダ取得する。
         '　　１）バインダのFolder.iniを読み込む。
-        Master.StackDBlist(CStr(BinderiniPath), Binderfoldinilist)
+        Master.StackDBlist(BinderiniPath, Binderfoldinilist)
         If Binderfoldinilist.Count = 0 Then
             Result = 32
             Exit Sub
@@ -267,7 +267,6 @@ Public Class Rk2GetRaku2Info
     Public Sub GetBinderinfo(ByVal Syokoname As String, ByVal CabinetName As String, ByVal BinderName As String, _
                              ByRef Result As Integer)
         Dim Binderinipath As String
-        Dim BunderinfoList As New List(Of String)
         Dim i As Integer
 
         '　　バインダのini-ファイルパスを作成する。
@@ -282,7 +281,7 @@ Public Class Rk2GetRaku2Info
 
         ' Binderinilist is passed ByRef, so this replaces the class field. GetPageInfo and
         ' GetEditInfo then read it.
-        Call Sutack_Binderini(Binderinipath, Binderinilist, Result)
+        Call Stack_Binderini(Binderinipath, Binderinilist, Result)
         If Result <> 0 Then
             Exit Sub
         End If
@@ -367,7 +366,7 @@ Public Class Rk2GetRaku2Info
 
     End Sub
 
-    Public Sub Sutack_Binderini(ByVal Binderinipath As String, ByRef Binderinilist As List(Of String), _
+    Public Sub Stack_Binderini(ByVal Binderinipath As String, ByRef Binderinilist As List(Of String), _
                                 ByRef Result As Integer)
 
         Result = 0
@@ -393,7 +392,7 @@ Public Class Rk2GetRaku2Info
         Dim listpagearray() As String
         Dim pagestring As String
         Dim pageparameter As String
-        Dim CompalePlage As String
+        Dim ComparePage As String
         Dim ContentFlagP As String
         Dim ContentTypeP As String
         Dim ContentNoPageP As String
@@ -413,7 +412,7 @@ Public Class Rk2GetRaku2Info
         sectorstring = ""
         pageparameter = ""
         PageInfoF = ""
-        CompalePlage = ""
+        ComparePage = ""
         IndexContentP = ""
         IndexColor_RedP = ""
         IndexColor_GreenP = ""
@@ -441,20 +440,20 @@ Public Class Rk2GetRaku2Info
                 listpagearray = Binderinilist(btic).Split("="c)
                 If listpagearray.Length > 1 Then
                     ' A Flag line is a key that contains "Flag" but not "ContentFlag". For
-                    ' example, "Page3Flag=1" sets CompalePlage to "Page3" and pageparameter to
+                    ' example, "Page3Flag=1" sets ComparePage to "Page3" and pageparameter to
                     ' "1". Only keys with the prefix "Page3" are collected after that.
                     If listpagearray(0).Length = listpagearray(0).Replace("ContentFlag", "").Length AndAlso _
                        listpagearray(0).Length <> listpagearray(0).Replace("Flag", "").Length Then
                         sectorstring = listpagearray(0).Replace("Flag", "")
-                        CompalePlage = sectorstring
+                        ComparePage = sectorstring
                         pageparameter = listpagearray(1)
                     End If
                     ' A record is appended when the page name differs from the last one seen. That
                     ' happens on the Flag line that opens each page, and the fields collected for the
                     ' page before it are cleared.
-                    If PageInfoF <> CompalePlage Then
-                        PageInfoList.Add(CompalePlage)
-                        PageInfoF = CompalePlage
+                    If PageInfoF <> ComparePage Then
+                        PageInfoList.Add(ComparePage)
+                        PageInfoF = ComparePage
                         IndexContentP = ""
                         IndexColor_RedP = ""
                         IndexColor_GreenP = ""
@@ -471,79 +470,79 @@ Public Class Rk2GetRaku2Info
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexContent", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexContent", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexContentP = listpagearray(1).Replace(Chr(34), "")
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexColor_Red", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexColor_Red", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexColor_RedP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexColor_Green", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexColor_Green", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexColor_GreenP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexColor_Blue", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexColor_Blue", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexColor_BlueP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexHeight", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexHeight", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexHeightP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("IndexTopPos", "").Length Then
                         sectorstring = listpagearray(0).Replace("IndexTopPos", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             IndexTopPosP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("FilePageID", "").Length Then
                         sectorstring = listpagearray(0).Replace("FilePageID", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             FilePageP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("PswPdf", "").Length Then
                         sectorstring = listpagearray(0).Replace("PswPdf", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             PswPdfP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("InsProdFlg", "").Length Then
                         sectorstring = listpagearray(0).Replace("InsProdFlg", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             InsProdFlgP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("ContentFlag", "").Length Then
                         sectorstring = listpagearray(0).Replace("ContentFlag", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             ContentFlagP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("ContentType", "").Length Then
                         sectorstring = listpagearray(0).Replace("ContentType", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             ContentTypeP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("ContentNoPage", "").Length Then
                         sectorstring = listpagearray(0).Replace("ContentNoPage", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             ContentNoPageP = listpagearray(1)
                         End If
                     End If
                     If listpagearray(0).Length <> listpagearray(0).Replace("ContentText", "").Length Then
                         sectorstring = listpagearray(0).Replace("ContentText", "")
-                        If CompalePlage = sectorstring Then
+                        If ComparePage = sectorstring Then
                             ContentTextP = listpagearray(1).Replace(Chr(34), "")
                         End If
                     End If
@@ -552,7 +551,7 @@ Public Class Rk2GetRaku2Info
                     ' fields. Record layout: name, Flag, FilePageID, PswPdf, InsProdFlg, ContentFlag,
                     ' ContentType, ContentNoPage, ContentText, making nine comma-separated fields.
                     If PageInfoList.Count > 0 Then
-                        PageInfoList(PageInfoList.Count - 1) = CompalePlage & "," _
+                        PageInfoList(PageInfoList.Count - 1) = ComparePage & "," _
                                   & pageparameter & "," _
                                   & FilePageP & "," _
                                   & PswPdfP & "," _
@@ -578,8 +577,6 @@ Public Class Rk2GetRaku2Info
                            ByRef Result As Integer)
         Dim breakflg As Boolean
         Dim Annotationstring As String
-        Dim Annotationarray() As String
-        Dim Annotationset As String
         Result = 0
         breakflg = False
         AnotationCount = 0
@@ -592,8 +589,6 @@ Public Class Rk2GetRaku2Info
             ' later sections count as well, because the flag is never cleared.
             If breakflg = True AndAlso _
                                 Annotationstring.Length <> Annotationstring.Replace("TextContent", "").Length Then
-                Annotationarray = Annotationstring.Split("E"c)
-                Annotationset = Annotationarray(0)
                 AnotationCount += 1
             End If
         Next
