@@ -30,7 +30,6 @@ Public Class Rk2PutAllBinderInfo
     Private System_Env_Folder As String
     Private System_Data_Folder As String
     Private LinkFolder_PathName As String
-    Dim Raku2URL As String
     Dim Raku2Model As String
     ''' <summary>
     ''' File name only; Put_AllCrtTable writes it under System_Data_Folder.
@@ -82,15 +81,13 @@ Public Class Rk2PutAllBinderInfo
     ''' <summary>
     ''' Filled and cleared by Stack_BinderTitlelist.
     ''' </summary>
-    Dim BindeTitleList As List(Of String)
+    Dim BinderTitleList As List(Of String)
 
     ''' <summary>
     ''' Result is 0 on success; any other value is the code of the step that failed (1, 10 to
     ''' 12, 20, 30, 40, 50, 51, 60, 70 to 72, 80, 81).
     ''' </summary>
     Public Sub Rk2PutAllBinderTable(ByVal RkSysComPath As String, ByVal LinkFolderPathName As String, ByRef Result As Integer)
-        Dim sw As New System.Diagnostics.Stopwatch()
-        sw.Start()
 
         Result = 0
 
@@ -112,7 +109,6 @@ Public Class Rk2PutAllBinderInfo
         ' LinkFolder_PathName is the root of every Folder.ini path and is stripped from the
         ' pdf paths in the output.
         LinkFolder_PathName = ctlini.LinkFolder
-        Raku2URL = ctlini.LinkFolder
         ' Put_AllCrtTable writes the pdf column with "/" for model CS.
         Raku2Model = ctlini.Raku2Model
 
@@ -131,7 +127,6 @@ Public Class Rk2PutAllBinderInfo
         '必要な入力情報を収集し、出力処理を実行
         Put_AllCrtTable(Result)
 
-        sw.Stop()
     End Sub
 
     ''' <summary>
@@ -143,7 +138,6 @@ Public Class Rk2PutAllBinderInfo
         '邑庭設定(Folder.ini)の格納
         Dim i As Integer
         Dim j As Integer
-        Dim k As Integer
 
         Dim SyokoName As String
         Dim CabinetName As String
@@ -160,8 +154,6 @@ Public Class Rk2PutAllBinderInfo
                 Exit Sub
             End If
 
-            'SyokoName_TBLの格納数を調査
-            k = SyokoName_TBL.Length
             '邑庭単位に下位の構造について各種ファイルからPdfまでのpathを取得する
             For i = 0 To MaxSyoko - 1
                 '邑庭がは空白の場合は終了
@@ -179,7 +171,7 @@ Public Class Rk2PutAllBinderInfo
                     Exit Sub
                 End If
                 'キャビネット名を格納する
-                Srore_CabinetName_TBL(i, Result)  '格納先を示す添え字を渡す
+                Store_CabinetName_TBL(i, Result)  '格納先を示す添え字を渡す
                 If Result <> 0 Then
                     Exit Sub
                 End If
@@ -199,7 +191,7 @@ Public Class Rk2PutAllBinderInfo
                     End If
 
                     'バインダ名を格納する
-                    Srore_BinderName_TBL(i, j, Result)   '格納先を示す添え字を渡す
+                    Store_BinderName_TBL(i, j, Result)   '格納先を示す添え字を渡す
                     If Result <> 0 Then
                         Exit Sub
                     End If
@@ -415,7 +407,7 @@ Public Class Rk2PutAllBinderInfo
     ''' i is the storage index; the cabinet names go into CabinetName_TBL(i, 0) onward. More
     ''' names than the table holds are reported as Result 40.
     ''' </summary>
-    Public Sub Srore_CabinetName_TBL(ByRef i As Object, ByRef Result As Object)
+    Public Sub Store_CabinetName_TBL(ByRef i As Object, ByRef Result As Object)
         Dim syoko_name As String()
         Dim j As Integer
 
@@ -519,7 +511,7 @@ Public Class Rk2PutAllBinderInfo
     ''' 43 names are reported as Result 60, and the message shows i, j and the raw list so the
     ''' cabinet can be found.
     ''' </summary>
-    Public Sub Srore_BinderName_TBL(ByRef i As Object, ByRef j As Object, ByRef Result As Object)
+    Public Sub Store_BinderName_TBL(ByRef i As Object, ByRef j As Object, ByRef Result As Object)
         Dim syoko_name As String()
         Dim k As Integer
 
@@ -551,7 +543,6 @@ Public Class Rk2PutAllBinderInfo
         Dim sr As IO.StreamReader
         Dim line As String
         Dim Retry As Integer
-        Dim L As Integer
         Dim k As Integer
         For k = 0 To MaxBinder - 1
             ini_Path = ""
@@ -611,7 +602,6 @@ Public Class Rk2PutAllBinderInfo
                             Exit While
                         End If
                         '格納処理　
-                        L = line.Length
                         ' Every double quote is removed from values, e.g. Title="Q1" stores
                         ' Q1. A title can hold two parts, which Put_AllCrtTable splits.
                         If line.StartsWith("Title=") = True Then
@@ -855,7 +845,7 @@ Public Class Rk2PutAllBinderInfo
         Dim CabinetName, BinderTitle As String
         Dim Syokoname As String
         Dim i, j, k As Integer
-        Dim BinderInfoList As New List(Of String)
+        Dim BinderInfoList As List(Of String)
         BinderInfoList = AllBinderInfolist
 
         Dim Pre_Syokoname As String
@@ -891,7 +881,7 @@ Public Class Rk2PutAllBinderInfo
                 k = 1
             End If
         Next
-        BindeTitleList = New List(Of String)
+        BinderTitleList = New List(Of String)
         For j = 0 To BinderInfoList.Count - 1
             strArray = BinderInfoList.Item(j).Split(Chr(44))
             Syokoname = strArray(0)
@@ -903,31 +893,29 @@ Public Class Rk2PutAllBinderInfo
 
     Public Sub Stack_BinderTitlelist(ByVal Syokoname, ByVal CabinetName, ByVal BinderTitle)
         Dim i, j As Integer
-        ' The cabinet of the previous call: its titles stay in BindeTitleList until the
+        ' The cabinet of the previous call: its titles stay in BinderTitleList until the
         ' sorted rows move on to another cabinet.
         Static SyokoIndex As Integer
         Static CabinetIndex As Integer
         Dim EndSearch As Boolean = False
 
-        ' 19 and 79 are MaxSyoko - 1 and MaxCabinet - 1; they must change together with those
-        ' constants.
-        For i = 0 To 19
+        For i = 0 To MaxSyoko - 1
             If SyokoName_TBL(i) <> "" Then
                 If SyokoName_TBL(i) = Syokoname Then
-                    For j = 0 To 79
+                    For j = 0 To MaxCabinet - 1
                         If CabinetName_TBL(i, j) <> "" Then
                             If CabinetName_TBL(i, j) = CabinetName Then
                                 If i <> SyokoIndex OrElse j <> CabinetIndex Then
-                                    BindeTitleList.Clear()
+                                    BinderTitleList.Clear()
                                 End If
-                                BindeTitleList.Add(BinderTitle)
+                                BinderTitleList.Add(BinderTitle)
                                 SyokoIndex = i
                                 CabinetIndex = j
                                 EndSearch = True
                                 Exit For
                             End If
                         Else
-                            BindeTitleList.Clear()
+                            BinderTitleList.Clear()
                         End If
                     Next
                     If EndSearch Then
@@ -936,8 +924,8 @@ Public Class Rk2PutAllBinderInfo
                 End If
             End If
         Next
-        For i = 0 To BindeTitleList.Count - 1
-            BinderTitle_TBL(SyokoIndex, CabinetIndex, i) = BindeTitleList(i)
+        For i = 0 To BinderTitleList.Count - 1
+            BinderTitle_TBL(SyokoIndex, CabinetIndex, i) = BinderTitleList(i)
         Next
     End Sub
 
