@@ -1,5 +1,3 @@
-using Microsoft.VisualBasic;
-using Rk2getrk2linkfolder.My;
 using StackMasterlist;
 using System;
 using System.Collections.Generic;
@@ -75,11 +73,9 @@ namespace Rk2getrk2linkfolder
 
             
 
-            int i2;
-            int loopTo = inistacklist.Count - 1;
             // Only the first line that contains the key is used. The loop returns as soon as it
             // has one.
-            for (i2 = 0; i2 <= loopTo; i2++)
+            for (int i2 = 0; i2 < inistacklist.Count; i2++)
             {
                 //DataFolder="C:\Program Files (x86)\PFU\Raku2TOM\2014\system\Raku2Link\2014\Raku2LibLink"
 
@@ -141,9 +137,7 @@ namespace Rk2getrk2linkfolder
             ShowStatelist = new List<string>();
 
                         //個人設定のiniファイルからリンクフォルダ候補を引く
-            int i2;
-            int loopTo = PSinilist.Count - 1;
-            for (i2 = 0; i2 <= loopTo; i2++)
+            for (int i2 = 0; i2 < PSinilist.Count; i2++)
             {
 
                 // Each line is tested against all six keys on its own. The values go into the
@@ -188,10 +182,8 @@ namespace Rk2getrk2linkfolder
 
 
 
-            int i3;
             //リンクフォルダが使えるかの判別
-            int loopTo1 = ShowStatelist.Count - 1;
-            for (i3 = 0; i3 <= loopTo1; i3++)
+            for (int i3 = 0; i3 < ShowStatelist.Count; i3++)
             {
                 if (ShowStatelist[i3] == "1")
                    
