@@ -7,10 +7,9 @@ Public Class Rk2PutPageInfo
 
 
     Dim copyright$ = "copyright Example Works"
-    Dim BinderInfolist As List(Of String)
     Dim Binderinilist As List(Of String)
     Dim IndexInfolist As List(Of String)
-    Dim ContensInfolist As List(Of String)
+    Dim ContentsInfolist As List(Of String)
     Dim PageCounttext$
     Dim PageFlag$
     Dim PageIndexContent$
@@ -26,7 +25,6 @@ Public Class Rk2PutPageInfo
     Dim PageContentType$
     Dim PageContentNoPage$
     Dim PageContentText$
-    Dim バインダ識別名称$
 
     Public Sub PutPageInfo(System_Data_Folder, バインダ識別名称, BinderiniPath)
 
@@ -36,7 +34,7 @@ Public Class Rk2PutPageInfo
         Master.StackDBlist(BinderiniPath, Binderinilist)
 
         IndexInfolist = New List(Of String)
-        ContensInfolist = New List(Of String)
+        ContentsInfolist = New List(Of String)
 
 
         ' Each "[PageInfo]" line starts its own scan to the end. Pages after a second header are
@@ -99,7 +97,7 @@ Public Class Rk2PutPageInfo
 
                     If Binderinilist(i) = "Page" & i2 & "Flag=0" Then
                         StackContentsPage(i2, i)
-                        Stack_ContensInfolist()
+                        Stack_ContentsInfolist()
 
                         Exit For
 
@@ -121,10 +119,6 @@ Public Class Rk2PutPageInfo
     End Sub
 
     Public Sub StackIndexPage(Pagecount, i)
-
-        Dim bStackFlag As Boolean = False
-
-        Dim PageContents$ = ""
 
         ' The keys of one page must follow its Flag line without a gap. The first line not
         ' starting with "PageN" ends the page, and the end of the list also ends it.
@@ -197,10 +191,6 @@ Public Class Rk2PutPageInfo
     End Sub
 
     Public Sub StackContentsPage(Pagecount, i)
-
-        Dim bStackFlag As Boolean = False
-
-        Dim PageContents$ = ""
 
         For i2 As Integer = i To 9999
 
@@ -277,7 +267,7 @@ Public Class Rk2PutPageInfo
     ''' <summary>
     ''' The nine columns are written in this order to the contents CSV.
     ''' </summary>
-    Public Sub Stack_ContensInfolist()
+    Public Sub Stack_ContentsInfolist()
 
         Dim ContentsInfo$ =
             PageCounttext & "," &
@@ -290,7 +280,7 @@ Public Class Rk2PutPageInfo
             PageContentNoPage & "," &
             PageContentText
 
-        ContensInfolist.Add(ContentsInfo)
+        ContentsInfolist.Add(ContentsInfo)
 
     End Sub
 
@@ -322,7 +312,6 @@ Public Class Rk2PutPageInfo
         Next i
 
         ' After this, IndexInfolist holds only the deduplicated entries.
-        IndexInfolist = New List(Of String)
         IndexInfolist = IndexInfo
 
         ' Every case-sensitive "Data" in the path is replaced, for example "C:\App\Data" becomes
@@ -347,7 +336,7 @@ Public Class Rk2PutPageInfo
         End If
 
         Dim InfoPath$ = InfoFolder & "\" & バインダ識別名称 & "_目次情報.csv"
-        PutMasterlist.PutDBlist(InfoPath, ContensInfolist)
+        PutMasterlist.PutDBlist(InfoPath, ContentsInfolist)
 
     End Sub
 
