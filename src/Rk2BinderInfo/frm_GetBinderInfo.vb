@@ -246,10 +246,10 @@ Public Class frm_GetBinderInfo
                     If Result <> 0 Then
                         Errlist.Add("Rk2GetRaku2Info.GetEditInfo," & SyokoNamelist(l) & "," & CabinetNameList(i) & "," & BinderNamelist(j) & "," & Result)
                     End If
-                    ' AnotationCount is the value left by the GetEditInfo call just made.
+                    ' AnnotationCount is the value left by the GetEditInfo call just made.
                     ' GetBinderinfo is called again before adding, so Department belongs to this
                     ' binder.
-                    If Rk2GetRaku2Info.AnotationCount = 0 Then
+                    If Rk2GetRaku2Info.AnnotationCount = 0 Then
                     Else
                         Rk2GetRaku2Info.GetBinderinfo(SyokoNamelist(l), CabinetNameList(i), BinderNamelist(j), Result)
                         If Result <> 0 Then
@@ -606,7 +606,7 @@ Public Class frm_GetBinderInfo
         Application.DoEvents()
         ' Removes the old check reports first. Several checks write nothing when there are no
         ' hits, so a missing file means OK.
-        ChekfileDelete()
+        CheckfileDelete()
 
 
         Dim FilePath = System_Data_Folder & "\バインダ情報ファイル.csv"
@@ -804,7 +804,7 @@ Public Class frm_GetBinderInfo
             End If
         Next
         FilePath = System_Data_Folder & "\バインダ使用制限文字チェックリスト.csv"
-        ' Written only when there are hits. ChekfileDelete has already removed the previous file.
+        ' Written only when there are hits. CheckfileDelete has already removed the previous file.
         If PosBinderNamelist.Count > 0 Then
             PosBinderNamelist.Sort()
             Putlist.PutDBlist(FilePath, PosBinderNamelist)
@@ -1314,7 +1314,7 @@ Public Class frm_GetBinderInfo
         BinderName = filename.Substring(filename.LastIndexOf("_") + 1, filename.Length() - filename.LastIndexOf("_") - 1)
     End Sub
 
-    Public Sub ChekfileDelete()
+    Public Sub CheckfileDelete()
         Try
             Dim FilePath As String
             FilePath = System_Data_Folder & "\同一のバインダタイトルリスト.csv"

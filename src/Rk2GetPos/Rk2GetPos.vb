@@ -6,7 +6,7 @@ Public Class Rk2GetPos
 
     Public LinkFolderPath As String
     Public SyokoNamelist As List(Of String)
-    Public BainderInfolist As List(Of String)
+    Public BinderInfolist As List(Of String)
 
     ''' <summary>
     ''' Rows are read as shelf, cabinet, title 1, title 2, binder name. All four keys must match
@@ -15,36 +15,36 @@ Public Class Rk2GetPos
     ''' </summary>
     Public Sub Rk2GetBinderName(ByVal System_Data_Folder, ByVal 書庫名, ByVal キャビネット名, ByVal タイトル１, ByVal タイトル２, ByRef バインダ名)
         Dim BinderInfoPath As String
-        Dim BainderInfo() As String
+        Dim BinderInfo() As String
 
         バインダ名 = ""
         BinderInfoPath = System_Data_Folder & "\バインダ情報ファイル.csv"
 
-        Master.StackDBlist(BinderInfoPath, BainderInfolist)
+        Master.StackDBlist(BinderInfoPath, BinderInfolist)
 
 
-        For i = 0 To BainderInfolist.Count - 1
-            BainderInfo = BainderInfolist(i).Split(",")
-            If 書庫名 = BainderInfo(0) Then
+        For i = 0 To BinderInfolist.Count - 1
+            BinderInfo = BinderInfolist(i).Split(",")
+            If 書庫名 = BinderInfo(0) Then
 
             Else
                 GoTo nextrecord
             End If
-            If キャビネット名 = BainderInfo(1) Then
+            If キャビネット名 = BinderInfo(1) Then
             Else
                 GoTo nextrecord
             End If
-            If タイトル１ = BainderInfo(2) Then
+            If タイトル１ = BinderInfo(2) Then
             Else
                 GoTo nextrecord
             End If
-            If タイトル２ = BainderInfo(3) Then
+            If タイトル２ = BinderInfo(3) Then
             Else
                 GoTo nextrecord
             End If
 
 
-            バインダ名 = BainderInfo(4)
+            バインダ名 = BinderInfo(4)
 nextrecord:
         Next
 

@@ -37,7 +37,7 @@ Public Class Rk2GetRaku2Info
     ''' <summary>
     ''' Set by GetEditInfo.
     ''' </summary>
-    Public AnotationCount As Integer
+    Public AnnotationCount As Integer
     Dim PageInfoList As List(Of String)
 
     '2-2.所庫データ名一覧取得処理
@@ -570,7 +570,7 @@ Public Class Rk2GetRaku2Info
     End Sub
     ''' <summary>
     ''' Reads the Binderinilist field loaded by the last GetBinderinfo, like GetPageInfo.
-    ''' AnotationCount is reset to 0 on every call.
+    ''' AnnotationCount is reset to 0 on every call.
     ''' </summary>
     Public Sub GetEditInfo(ByVal syokoname As String, ByVal cabinetname As String, _
                            ByVal BinderName As String, ByRef PageInfoList As List(Of String), _
@@ -579,7 +579,7 @@ Public Class Rk2GetRaku2Info
         Dim Annotationstring As String
         Result = 0
         breakflg = False
-        AnotationCount = 0
+        AnnotationCount = 0
         For btic = 0 To Binderinilist.Count - 1
             Annotationstring = Binderinilist(btic)
             If Binderinilist(btic) = "[EditInfo]" Then
@@ -589,7 +589,7 @@ Public Class Rk2GetRaku2Info
             ' later sections count as well, because the flag is never cleared.
             If breakflg = True AndAlso _
                                 Annotationstring.Length <> Annotationstring.Replace("TextContent", "").Length Then
-                AnotationCount += 1
+                AnnotationCount += 1
             End If
         Next
 
