@@ -1,10 +1,11 @@
 ''' <summary>
-''' Jobs 4 and 5, and the rules of the parts that the jobs rest on, called as their callers call them.
+''' The library calls that the program's buttons do not reach, and the rules of the parts that
+''' the program rests on, called as their callers call them.
 ''' </summary>
 Public Class Rk2GetRaku2InfoTests
 
     <Fact>
-    Public Sub Job4_GetPageInfo_GivesOneRecordAPage_WithItsOwnFields()
+    Public Sub GetPageInfo_GivesOneRecordAPage_WithItsOwnFields()
         NewRunFolder()
         WriteIni("C:/L/Folder.ini", "[Folder]", "NameList=S")
         WriteIni("C:/L/S/C/B/B.ini", "[BinderInfo]", "Title=""T""", "", "[PageInfo]",
@@ -47,7 +48,7 @@ End Class
 Public Class Rk2GetPosTests
 
     <Fact>
-    Public Sub Job5_GetPos_GivesPositions_AndGetBinderName_TheBinderFolder()
+    Public Sub GetPos_GivesPositions_AndGetBinderName_TheBinderFolder()
         NewRunFolder()
         WriteIni("C:/L/Folder.ini", "[Folder]", "NameList=S0,S")
         WriteIni("C:/L/S/Folder.ini", "[Folder]", "NameList=C0,C")

@@ -1,10 +1,10 @@
 ''' <summary>
-''' Jobs 1 to 3: the program's three windows, opened as the program opens them.
+''' The program's three windows, opened as the program opens them.
 ''' </summary>
 Public Class MainWindowTests
 
     <Fact>
-    Public Sub Job1_MainWindow_ShowsModelAndLinkFolder_OrAsksForSettings()
+    Public Sub MainWindow_ShowsModelAndLinkFolder_OrAsksForSettings()
         NewRunFolder()
         Dim f As frm_main = Opened(Of frm_main)()
         Assert.Equal("動作環境設定を行なってください", Ctl(f, "ErrMsg1").Text)
@@ -26,7 +26,7 @@ Public Class SettingsWindowTests
     Const CtlIni As String = "C:/Rk2BinderInfo/ini/RkSystemCtl.ini"
 
     <Fact>
-    Public Sub Job2_Settings_FirstOpeningCreatesDefaults_AndSaveRewritesBothIni()
+    Public Sub Settings_FirstOpeningCreatesDefaults_AndSaveRewritesBothIni()
         NewRunFolder()
         Dim f As frm_EvtSet = Opened(Of frm_EvtSet)()
         Assert.True(Directory.Exists(DataFolder))
@@ -53,7 +53,7 @@ Public Class SettingsWindowTests
     ''' 戻る closes the dialog with Dispose once its question is answered; the timer does that.
     ''' </summary>
     <Fact>
-    Public Sub Job2_Settings_WhenTheDialogCloses_TheMainWindowRereadsAndStaysUsable()
+    Public Sub Settings_WhenTheDialogCloses_TheMainWindowRereadsAndStaysUsable()
         NewRunFolder()
         Dim f As frm_main = Opened(Of frm_main)()
         LaySettings("CS")
@@ -93,7 +93,7 @@ Public Class SettingsWindowTests
 End Class
 
 ''' <summary>
-''' Job 3 on the sample link folder of stubs/, copied to C:\Raku2Link.
+''' バインダ情報出力 on the sample link folder of stubs/, copied to C:\Raku2Link.
 ''' </summary>
 Public Class BinderInfoWindowTests
 
@@ -104,7 +104,7 @@ Public Class BinderInfoWindowTests
     End Function
 
     <Fact>
-    Public Sub Job3_AllBinderInfo_WritesARowPerBinder_AndTheBatchModeList()
+    Public Sub AllBinderInfo_WritesARowPerBinder_AndTheBatchModeList()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         Assert.Equal("C:\Raku2Link", Ctl(f, "lb_LinkFolderPath").Text)
         Click(f, "btn_AllBinderInfo")
@@ -117,7 +117,7 @@ Public Class BinderInfoWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_Annotation_ListsBindersWithTextContent_AndEachCheckWritesOnlyItsOwnErrors()
+    Public Sub Annotation_ListsBindersWithTextContent_AndEachCheckWritesOnlyItsOwnErrors()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         File.Delete("C:/Raku2Link/総務/契約書/B03/B03.ini")
         WriteIni("C:/Raku2Link/総務/規程/Folder.ini")
@@ -135,7 +135,7 @@ Public Class BinderInfoWindowTests
     ''' called as the button calls it.
     ''' </summary>
     <Fact>
-    Public Sub Job3_eDocSearch_GetBinderTitle_GivesTitle1AndPosition()
+    Public Sub eDocSearch_GetBinderTitle_GivesTitle1AndPosition()
         NewRunFolder()
         LaySampleLibrary()
         Dim t As New Rk2GetBinderTitle.Rk2GetBinderTitle
@@ -147,7 +147,7 @@ Public Class BinderInfoWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_PutPageInfo_WritesIndexAndContentsCsvPerBinder()
+    Public Sub PutPageInfo_WritesIndexAndContentsCsvPerBinder()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         WriteIni("C:/Rk2BinderInfo/ContentsInfo/old_目次情報.csv", "x")
         WriteIni("C:/Raku2Link/総務/規程/Folder.ini", "[Folder]", "NameList=B05,pdf06")
@@ -164,7 +164,7 @@ Public Class BinderInfoWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_BinderCheck_WritesEachList()
+    Public Sub BinderCheck_WritesEachList()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         Click(f, "btn_AllBinderInfo")
         Click(f, "btn_BinderCheck")
@@ -197,7 +197,7 @@ Public Class BinderInfoWindowTests
     <InlineData("B04", "0", "")>
     <InlineData("B02", "1", "0")>
     <InlineData("B01", "1", "1")>
-    Public Sub Job3_BinderCheck_EmptyBinderAndFirstIndexFlags(binder As String, emptyFlag As String, firstIndexFlag As String)
+    Public Sub BinderCheck_EmptyBinderAndFirstIndexFlags(binder As String, emptyFlag As String, firstIndexFlag As String)
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         Dim lines As List(Of String) = Nothing
         Dim title1 As String = "", title2 As String = "", empty As String = "", first As String = ""
@@ -208,7 +208,7 @@ Public Class BinderInfoWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_BinderCheck_EmptyBinderRow_CarriesTheLabel()
+    Public Sub BinderCheck_EmptyBinderRow_CarriesTheLabel()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         Dim rows As New List(Of String)
         f.バインダ情報取得("総務\契約書\B04\B04.ini", rows)
@@ -217,7 +217,7 @@ Public Class BinderInfoWindowTests
     End Sub
 
     <Fact>
-    Public Sub Job3_Exec_RunsTheFiveStepsInOrder_AndEndCloses()
+    Public Sub Exec_RunsTheFiveStepsInOrder_AndEndCloses()
         Dim f As frm_GetBinderInfo = OpenedOnSample()
         Click(f, "btn_Exec")
         Assert.Equal("バインダ情報を取得しました。出力件数 5件", Ctl(f, "lb_AllBinderInfo").Text)
