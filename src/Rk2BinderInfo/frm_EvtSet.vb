@@ -42,8 +42,6 @@ Public Class frm_EvtSet
     ''' it.
     ''' </summary>
     Dim ContinueFlg As String = ""
-    Dim System_Env_Folder As String
-    Dim System_Log_Folder As String
     Dim System_Data_Folder As String
     Dim Raku2Model As String
     Dim LinkFolder_PathName As String

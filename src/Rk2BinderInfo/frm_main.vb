@@ -14,8 +14,6 @@ Public Class frm_main
     ''' </summary>
     Dim RkSysComPath As String = "C:\Rk2BinderInfo\ini"
     Dim Raku2Model As String
-    Dim LinkFolder As String
-    Dim Rk2LinkFolderPath As String
     Dim currentlinkfolderlist As List(Of String)
     Dim Result As Integer
 

@@ -38,7 +38,6 @@ Public Class Rk2GetRaku2Info
     ''' Set by GetEditInfo.
     ''' </summary>
     Public AnnotationCount As Integer
-    Dim PageInfoList As List(Of String)
 
     '2-2.所庫データ名一覧取得処理
     '【処　理】

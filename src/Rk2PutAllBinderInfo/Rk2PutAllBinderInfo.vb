@@ -25,7 +25,6 @@ Public Class Rk2PutAllBinderInfo
     Public ctlini As New Rk2Systemctlini.Rk2Systemctlini
     Public Master As New StackMasterlist.StackMasterlist
     Dim copyright As String = "copyright PRIBERIX SYSTEM SOLUTION"
-    Dim RkSysComPath As String
     Private System_Ini_Folder As String
     Private System_Env_Folder As String
     Private System_Data_Folder As String
